@@ -141,7 +141,7 @@ Public Class SEERReportClass
 
 
         'Retrieve strings based on type
-        Dim objResource As New SEERResourceClass("DTSEERV19", "Report.drx")
+        Dim objResource As New SEERResourceClass("ELTEBEX", "Report.drx")
         seResource_Str_Replace_Solid_Edge_With_OemApplicationName = "Solid Edge"
 
         Try

@@ -49,7 +49,7 @@ Public Class SEERResourceClass
     '//////////////////////ENSURE THAT LOCATION POINT TO CORRECT LOCATION ////////////////////////////////////////////
     Public Function ReadResourceString(ByRef lHandle As Long) As String
         Dim sBuffer As String
-        Dim regClass As SEERRegistryClass = New SEERRegistryClass("ELTEBEX")
+        Dim regClass As SEERRegistryClass
         Dim nFormatIndex As Long = 0
         ' A flag value of 2 is LOAD_LIBRARY_AS_DATAFILE. The library is mapped only for reading
         ' resources, and none of its code runs.
@@ -58,6 +58,7 @@ Public Class SEERResourceClass
 
             'This code assumes that the resource should be always stored in the DLL 
             If (mAutorisedUser) Then
+                regClass = New SEERRegistryClass("DTSEERV19")
                 sBuffer = regClass.ReadRegistryKey(SEERRegistryClass.RegistryKeyString.ResourcePath) & "\" & cResoFileName 'in present version we are calling a fixed dll only one resource dll 
                 'is directly used for calling refer registry function where user has to select the directory
                 If sBuffer = "" Then
@@ -118,7 +119,7 @@ Public Class SEERResourceClass
     'binding of this will be static so will be in compile time only
     '///////////////////////////////////////////////////////////
     Public Function GetResourceHandle() As Integer
-        Dim regClass As SEERRegistryClass = New SEERRegistryClass("ELTEBEX")
+        Dim regClass As SEERRegistryClass
         Dim consolebuffer As String
         Dim nFormatIndex As Long = 0
 
@@ -129,6 +130,7 @@ Public Class SEERResourceClass
 
             'This code assumes that the resource should be always stored in the DLL 
             If (mAutorisedUser) Then
+                regClass = New SEERRegistryClass("DTSEERV19")
                 consolebuffer = regClass.ReadRegistryKey(SEERRegistryClass.RegistryKeyString.ResourcePath) & "\" & cResoFileName 'in present version we are calling a fixed dll only one resource dll 
                 'is directly used for calling refer registry function where user has to select the directory
                 If consolebuffer = "" Then
