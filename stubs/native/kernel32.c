@@ -4,6 +4,7 @@
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
+#include <sys/stat.h>
 
 #define MAX_MODULES 64
 
@@ -20,19 +21,18 @@ const char *seer_module_text(long long handle)
     return modules[handle - 1].text;
 }
 
-/* Reads the module at path ("\" taken as "/"); a path already loaded gives its handle again.
- * Returns a handle from 1 to MAX_MODULES, or 0 when the file can't be read or the table is full. */
+/* Reads the module file at path ("\" taken as "/"); a path already loaded gives its handle again.
+ * Returns a handle from 1 to MAX_MODULES, or 0 when no regular file can be read there or the table
+ * is full. */
 long long LoadLibraryExA(const char *path, long long file, int flags)
 {
-    char *unix_path, *p, *text;
+    char *unix_path, *p, *text = NULL;
     FILE *f;
-    long size;
+    struct stat st;
     int i;
 
     (void)file;
     (void)flags;
-    if (path == NULL)
-        return 0;
     unix_path = strdup(path);
     for (p = unix_path; *p; p++)
         if (*p == '\\')
@@ -42,18 +42,15 @@ long long LoadLibraryExA(const char *path, long long file, int flags)
             free(unix_path);
             return i + 1;
         }
-    f = fopen(unix_path, "rb");
-    if (i == MAX_MODULES || f == NULL || fseek(f, 0, SEEK_END) != 0 || (size = ftell(f)) < 0) {
-        if (f != NULL)
-            fclose(f);
+    f = i < MAX_MODULES ? fopen(unix_path, "rb") : NULL;
+    if (f != NULL && fstat(fileno(f), &st) == 0 && S_ISREG(st.st_mode) && (text = malloc(st.st_size + 1)) != NULL)
+        text[fread(text, 1, st.st_size, f)] = '\0';
+    if (f != NULL)
+        fclose(f);
+    if (text == NULL) {
         free(unix_path);
         return 0;
     }
-    rewind(f);
-    text = malloc(size + 1);
-    size = (long)fread(text, 1, size, f);
-    text[size] = '\0';
-    fclose(f);
     modules[i].path = unix_path;
     modules[i].text = text;
     return i + 1;
