@@ -17,6 +17,13 @@ Public Class ResourceTests
     End Sub
 
     <Fact>
+    Public Sub WrongPasswordIsRefused()
+        Environment.SetEnvironmentVariable("SEER_HOST_INSTALL_DIR", Path.GetDirectoryName(GetType(ResourceTests).Assembly.Location))
+        Dim handle As Long
+        Assert.Throws(Of UnauthorizedAccessException)(Function() New SEERResourceClass("DTSEERV19", "Report.drx").ReadResourceString(handle))
+    End Sub
+
+    <Fact>
     Public Sub MissingModuleGivesNothing()
         Environment.SetEnvironmentVariable("SEER_HOST_INSTALL_DIR", Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName)
         LangID.DefaultLangID = 1033
