@@ -13,9 +13,9 @@ Public Class SEERResourceClass
     'for finding any unresolved dll things
 
     Private Declare Function LoadImage Lib "User32" Alias "LoadImageA" (ByVal hinst As Long, ByVal lpsz As String, ByVal un1 As Long, ByVal N1 As Long, ByVal N2 As Long, ByVal un2 As Long) As Long
-    Private Declare Function FreeLibrary Lib "kernel32" (ByVal hLibModule As Long) As Long     'For linking 
-    Private Declare Function LoadLibraryEx Lib "kernel32" Alias "LoadLibraryExA" (ByVal lpLibFileName As String, ByVal hFile As Long, ByVal dwFlags As Integer) As Long
-    Private Declare Function LoadString Lib "User32" Alias "LoadStringW" (ByVal hInstance As Long, ByVal wID As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal s As String, ByVal nBufferMax As Integer) As Long
+    Private Declare Function FreeLibrary Lib "kernel32" (ByVal hLibModule As IntPtr) As Integer     'For linking 
+    Private Declare Function LoadLibraryEx Lib "kernel32" Alias "LoadLibraryExA" (ByVal lpLibFileName As String, ByVal hFile As IntPtr, ByVal dwFlags As Integer) As IntPtr
+    Private Declare Function LoadString Lib "User32" Alias "LoadStringW" (ByVal hInstance As IntPtr, ByVal wID As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> ByVal s As String, ByVal nBufferMax As Integer) As Integer
     'its take Unicode string now for microsoft office this should be ansii string
     'so implemented separate function for MS office level
     'Convert C to BASIC sample is used in this code PLZ reffer it again
@@ -59,11 +59,12 @@ Public Class SEERResourceClass
             'This code assumes that the resource should be always stored in the DLL 
             If (mAutorisedUser) Then
                 regClass = New SEERRegistryClass("DTSEERV19")
-                sBuffer = regClass.ReadRegistryKey(SEERRegistryClass.RegistryKeyString.ResourcePath) & "\" & cResoFileName 'in present version we are calling a fixed dll only one resource dll 
+                sBuffer = regClass.ReadRegistryKey(SEERRegistryClass.RegistryKeyString.ResourcePath) 'in present version we are calling a fixed dll only one resource dll 
                 'is directly used for calling refer registry function where user has to select the directory
                 If sBuffer = "" Then
                     Return ""
                 End If
+                sBuffer = sBuffer & "\" & cResoFileName
 
                 ' LoadLibraryEx returns 0 on failure, so lHandle is 0 whenever "" comes back from
                 ' this branch.
@@ -118,27 +119,30 @@ Public Class SEERResourceClass
     'Though it will allocate a handle memory does not change even in multitasking multithreaded process and 
     'binding of this will be static so will be in compile time only
     '///////////////////////////////////////////////////////////
-    Public Function GetResourceHandle() As Integer
+    Public Function GetResourceHandle() As Long
         Dim regClass As SEERRegistryClass
         Dim consolebuffer As String
         Dim nFormatIndex As Long = 0
 
-        Dim h1 As Integer = 0
-        Dim h As Integer = 0
+        Dim h1 As Long = 0
+        Dim h As Long = 0
 
         Try
 
             'This code assumes that the resource should be always stored in the DLL 
             If (mAutorisedUser) Then
                 regClass = New SEERRegistryClass("DTSEERV19")
-                consolebuffer = regClass.ReadRegistryKey(SEERRegistryClass.RegistryKeyString.ResourcePath) & "\" & cResoFileName 'in present version we are calling a fixed dll only one resource dll 
+                consolebuffer = regClass.ReadRegistryKey(SEERRegistryClass.RegistryKeyString.ResourcePath) 'in present version we are calling a fixed dll only one resource dll 
                 'is directly used for calling refer registry function where user has to select the directory
                 If consolebuffer = "" Then
                     Return 0
                 End If
-                ' Flag 1 is DONT_RESOLVE_DLL_REFERENCES. Both loads use the same path.
+                consolebuffer = consolebuffer & "\" & cResoFileName
+                ' Flag 1 is DONT_RESOLVE_DLL_REFERENCES. Both loads use the same path; the first
+                ' load is released once the second holds the module.
                 h1 = LoadLibraryEx(consolebuffer, CType(nFormatIndex, Long), 1)
                 h = LoadLibraryEx(consolebuffer, CType(nFormatIndex, Long), 2)
+                FreeLibrary(h1)
 
                 Return h  'success pass the handle to other function also
             Else

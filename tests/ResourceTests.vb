@@ -13,7 +13,10 @@ Public Class ResourceTests
         Dim lines = File.ReadAllLines(Path.Combine(install, "ResDLLs", "0409", "Report.drx"))
         Assert.Equal(lines(0), res.LoadResourceString(handle, 1))
         Assert.Equal(lines(27), res.LoadResourceString(handle, 28))
-        Assert.NotEqual(0, res.GetResourceHandle())
+        ' A handle is an address, here as on Windows; one above the 32-bit range must come back whole.
+        Using boxes = ModalForms.Closing()
+            Assert.Equal(lines(0), res.LoadResourceString(res.GetResourceHandle(), 1))
+        End Using
     End Sub
 
     <Fact>

@@ -4,11 +4,11 @@
 #include <stddef.h>
 #include <stdint.h>
 
-const char *seer_module_text(long long handle);
+const char *seer_module_text(intptr_t handle);
 
 /* Copies string id of the module into buffer, at most max - 1 UTF-16 units and a closing 0.
  * Returns the units copied; 0 for an unknown handle or id. */
-long long LoadStringW(long long handle, int id, uint16_t *buffer, int max)
+int LoadStringW(intptr_t handle, int id, uint16_t *buffer, int max)
 {
     const unsigned char *s = (const unsigned char *)seer_module_text(handle);
     int line = 1, n = 0;
