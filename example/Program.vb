@@ -47,7 +47,7 @@ Module Program
                     New RowStructure With {.SubSectionType = SubSection.InputSubSection1, .RowText = "Torque", .RowValue = "250", .RowUnit = "N m"},
                     New RowStructure With {.SubSectionType = SubSection.ResultSubSection1, .RowText = "Shear stress", .RowValue = "19.9", .RowUnit = "MPa"}}
         If New SEERReportClass("DTSEERV19").CreateReport(header, sections, rows) Then
-            Console.WriteLine("Report: {0}", GetSetting("SEER", "SEER_Common", "FilePath", ""))
+            Console.WriteLine("Report saved in: {0}", GetSetting("SEER", "SEER_Common", "FilePath", ""))
         End If
 
         ' J5

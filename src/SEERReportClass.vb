@@ -274,12 +274,13 @@ Public Class SEERReportClass
     ''' <summary>
     ''' Copies each supplied subsection into the slot for its type, so callers may pass them in any
     ''' order. A later entry of the same type overwrites an earlier one. Types that are not supplied
-    ''' leave their slot at None with an empty heading.
+    ''' leave their slot at None with an empty heading, also after an earlier report.
     ''' </summary>
     Private Function ArrangeSubSections(ByVal objSubSections() As SubSectionStructure) As Boolean
         Dim lintCount As Integer
 
         Try
+            Array.Clear(cSubSections, 0, cSubSections.Length)
             For lintCount = 0 To UBound(objSubSections)
 
                 Select Case objSubSections(lintCount).SubSectionType
@@ -496,7 +497,7 @@ Public Class SEERReportClass
 
     ''' <summary>
     ''' Shows the save dialog, then writes the header, every subsection slot with its heading and
-    ''' rows, and the footer. Any exception returns False.
+    ''' rows, and the footer. A cancelled dialog or any exception returns False.
     ''' </summary>
     Private Function WriteReport() As Boolean
         Dim lintCount As Integer
@@ -505,14 +506,14 @@ Public Class SEERReportClass
 
             'Create file with the user specified file path.
             If SaveFileDialog1.ShowDialog() = DialogResult.OK Then
-                ' The full chosen path, file name included, is stored in the settings below and
-                ' offered as the initial directory for the next report.
+                ' The folder of the chosen path is stored in the settings below and offered as the
+                ' initial directory for the next report.
                 Dim FileName As String = SaveFileDialog1.FileName
 
                 ' File.CreateText overwrites an existing file of the same name.
                 cObjWriteFile = File.CreateText(FileName)
-                'Save the file path in the registry
-                SaveSetting("SEER", "SEER_Common", "FilePath", FileName)
+                'Save the file's folder in the registry
+                SaveSetting("SEER", "SEER_Common", "FilePath", Path.GetDirectoryName(FileName))
                 'Write report header
                 WriteReportHeader()
 
@@ -541,7 +542,7 @@ Public Class SEERReportClass
                         cObjWriteFile.WriteLine(Trim(UCase(cSubSections(lintCount).SubSectionHeading)))
 
                     End If
-                    WriteRows(cSubSections(lintCount).SubSectionType)
+                    If cSubSections(lintCount).SubSectionType <> SubSection.None Then WriteRows(cSubSections(lintCount).SubSectionType)
 
                 Next
 
@@ -549,11 +550,9 @@ Public Class SEERReportClass
                 cObjWriteFile.Write(vbNewLine)
                 cObjWriteFile.Write(Trim(cReportFooter))
                 cObjWriteFile.Close()
+                WriteReport = True
             End If
 
-            ' This is also reached when the dialog is cancelled, so True does not mean a file was
-            ' written.
-            WriteReport = True
         Catch ex As Exception
             WriteReport = False
         End Try
@@ -561,7 +560,7 @@ Public Class SEERReportClass
     End Function
     ''' <summary>
     ''' Returns False for an unauthorised caller, a failed string load, a standard outside 1 to 4,
-    ''' an empty component name, a subsection of type None, or any exception.
+    ''' an empty component name, a subsection of type None, a report not written, or any exception.
     ''' </summary>
     Function CreateReport(ByVal structReportHeader As ReportHeaderStructure _
                               , ByVal structSubSections() As SubSectionStructure _
@@ -639,10 +638,7 @@ Public Class SEERReportClass
                 'Call function which arranges the subsections in Order 
                 If ArrangeSubSections(structSubSections) Then
 
-                    ' The result of WriteReport is not passed on, so True is returned even when
-                    ' the dialog was cancelled or writing failed.
-                    WriteReport()
-                    CreateReport = True
+                    CreateReport = WriteReport()
                 Else
 
                     MsgBox(cErrorStrings(0), MsgBoxStyle.Information)

@@ -50,7 +50,7 @@ Public Class ReportTests
                         "Stress: 80 MPa", "End of report"}
         Assert.Equal(expected, lines.Select(Function(l) l.Trim()).Where(Function(l) expected.Contains(l)))
         Assert.Equal("End of report", lines.Last())
-        Assert.Equal(cTarget, GetSetting("SEER", "SEER_Common", "FilePath", ""))
+        Assert.Equal(Path.GetDirectoryName(cTarget), GetSetting("SEER", "SEER_Common", "FilePath", ""))
     End Sub
 
     <Fact>
