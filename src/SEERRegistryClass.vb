@@ -53,6 +53,7 @@ Public Class SEERRegistryClass
             If key Is Nothing Then
                 Return False
             Else
+                key.Close()
                 Return True
             End If
         Catch ex As ObjectDisposedException
@@ -102,7 +103,9 @@ Public Class SEERRegistryClass
                     End Select
 
                     ' A missing value returns an empty string, not "False".
-                    Return CStr(key.GetValue(cSubKeyName, ""))
+                    Dim value As String = CStr(key.GetValue(cSubKeyName, ""))
+                    key.Close()
+                    Return value
                 Else
                     Return ""
                 End If
@@ -220,6 +223,7 @@ Public Class SEERRegistryClass
             If key Is Nothing Then
                 Return False
             Else
+                key.Close()
                 Return True
             End If
         Catch
@@ -244,6 +248,7 @@ Public Class SEERRegistryClass
             'Add a Key value
             If DoesKeyExists1(KeyName) = True Then
                 key.SetValue(SubKeyName, SubKeyValue)
+                key.Close()
                 Return True
             Else
                 Return False
@@ -272,13 +277,15 @@ Public Class SEERRegistryClass
                 Dim key As RegistryKey
                 Select Case cKeyHive
                     Case RegistryHive.CurrentUser
-                        key = Registry.CurrentUser.OpenSubKey(KeyName)
+                        key = Registry.CurrentUser.OpenSubKey(KeyName, True)
                     Case RegistryHive.LocalMachine
-                        key = Registry.LocalMachine.OpenSubKey(KeyName)
+                        key = Registry.LocalMachine.OpenSubKey(KeyName, True)
                 End Select
 
                 'Delete a Key value
                 key.DeleteSubKey(SubKeyName)
+                key.Close()
+                Return True
             End If
         Catch ex As ObjectDisposedException
             MsgBox(ex.Message)
@@ -304,13 +311,14 @@ Public Class SEERRegistryClass
                 Dim key As RegistryKey
                 Select Case cKeyHive
                     Case RegistryHive.CurrentUser
-                        key = Registry.CurrentUser.OpenSubKey(KeyName)
+                        key = Registry.CurrentUser
                     Case RegistryHive.LocalMachine
-                        key = Registry.LocalMachine.OpenSubKey(KeyName)
+                        key = Registry.LocalMachine
                 End Select
 
-                'Delete a Key value
+                'Delete the key with its subkeys
                 key.DeleteSubKeyTree(KeyName)
+                Return True
             End If
         Catch ex As ObjectDisposedException
             MsgBox(ex.Message)
