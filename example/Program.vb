@@ -2,7 +2,7 @@ Imports SEERCommon.SEERReportClass
 Imports SolidEdge.Framework.Interop
 
 ''' <summary>
-''' Runs J1 to J5 as a calculation module does, with the stand-in host from stubs/. Start it with
+''' Calls each class of the library as a calculation module does, with the stand-in host from stubs/. Start it with
 ''' SEER_HOST_INSTALL_DIR set to the folder that holds ResDLLs (see README.md).
 ''' </summary>
 Module Program
@@ -18,13 +18,13 @@ Module Program
         host.ActiveDocument = doc
         LangID.DefaultLangID = 1033
 
-        ' J1
+        ' The Engineering Reference folders
         Dim reg As New SEERRegistryClass("DTSEERV19")
         For Each folder In {SEERRegistryClass.RegistryKeyString.ParPath, SEERRegistryClass.RegistryKeyString.DataPath, SEERRegistryClass.RegistryKeyString.ResourcePath}
             Console.WriteLine("{0}: {1}", folder, reg.ReadRegistryKey(folder))
         Next
 
-        ' J2
+        ' The resource strings
         Dim res As New SEERResourceClass("ELTEBEX", "Report.drx")
         Dim handle As Long
         Console.WriteLine("Strings: {0}", res.ReadResourceString(handle))
@@ -32,14 +32,14 @@ Module Program
             Console.WriteLine("  {0}: {1}", id, res.LoadResourceString(handle, id))
         Next
 
-        ' J3
+        ' The units of the active document
         Dim uom As New SEERUnitOfMeasureClass("ELTEBEX")
         Console.WriteLine("Units: length {0}/{1}, angle {2}/{3}, area {4}/{5}, volume {6}/{7}, mass {8}/{9}, density {10}/{11}, torque {12}/{13}",
                           uom.LengthUnit, uom.LengthPrecision, uom.AngleUnit, uom.AnglePrecision, uom.AreaUnit, uom.AreaPrecision,
                           uom.VolumeUnit, uom.VolumePrecision, uom.MassUnit, uom.MassPrecision, uom.DensityUnit, uom.DensityPrecision,
                           uom.TorqueUnit, uom.TorquePrecision)
 
-        ' J4: the Save As dialog opens.
+        ' The text report: the Save As dialog opens.
         Dim header As New ReportHeaderStructure With {.Standard = 1, .ComponentName = "Shaft", .Author = Environment.UserName, .DateCreated = Date.Today.ToShortDateString()}
         Dim sections = {New SubSectionStructure With {.SubSectionType = SubSection.InputSubSection1, .SubSectionHeading = "Geometry"},
                         New SubSectionStructure With {.SubSectionType = SubSection.ResultSubSection1, .SubSectionHeading = "Stresses"}}
@@ -50,7 +50,7 @@ Module Program
             Console.WriteLine("Report saved in: {0}", GetSetting("SEER", "SEER_Common", "FilePath", ""))
         End If
 
-        ' J5
+        ' The service factor dialog
         Dim dialog As New ServiceFactor
         dialog.comboDrivingMachine.Items.AddRange({"Uniform", "Light shocks", "Moderate shocks", "Heavy shocks"})
         dialog.lblApplicationFactor.Text = "Application factor"

@@ -1,6 +1,6 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>J1: the Engineering Reference folders.</summary>
+''' <summary>The Engineering Reference folders.</summary>
 Public Class RegistryTests
 
     <Fact>

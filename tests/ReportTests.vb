@@ -1,7 +1,7 @@
 Imports SEERCommon.SEERReportClass
 Imports SolidEdge.Framework.Interop
 
-''' <summary>J4: the text report, with the stand-in host running.</summary>
+''' <summary>The text report, with the stand-in host running.</summary>
 Public Class ReportTests
     Implements IDisposable
 

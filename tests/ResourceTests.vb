@@ -1,4 +1,4 @@
-''' <summary>J2: the resource strings of Report.drx.</summary>
+''' <summary>The resource strings of Report.drx.</summary>
 Public Class ResourceTests
 
     <Fact>

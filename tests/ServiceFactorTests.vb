@@ -1,7 +1,7 @@
 Imports System.Globalization
 Imports System.Threading
 
-''' <summary>J5: the service factor dialog, filled as its caller fills it.</summary>
+''' <summary>The service factor dialog, filled as its caller fills it.</summary>
 Public Class ServiceFactorTests
 
     Private Shared Function FilledDialog() As ServiceFactor

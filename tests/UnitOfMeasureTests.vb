@@ -1,6 +1,6 @@
 Imports SolidEdge.Framework.Interop
 
-''' <summary>J3: the units of the active document.</summary>
+''' <summary>The units of the active document.</summary>
 Public Class UnitOfMeasureTests
 
     <Fact>
