@@ -134,7 +134,7 @@ Public Class SEERReportClass
     ''' 28. Any exception while reading returns False.
     ''' </summary>
     Private Function MapStrings() As Boolean
-        Dim plngRegisterID As Long
+        Dim lngResourceHandle As Long
         Dim lintCount As Integer
 
         Dim seResource_Str_Replace_Solid_Edge_With_OemApplicationName As String
@@ -151,8 +151,8 @@ Public Class SEERReportClass
             End If
 
             lintCount = 1
-            objResource.ReadResourceString(plngRegisterID)
-            cReportHeading1 = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            objResource.ReadResourceString(lngResourceHandle)
+            cReportHeading1 = objResource.LoadResourceString(lngResourceHandle, lintCount)
             ' An empty first heading is taken to mean the resource file is missing. Its message is
             ' shown and MapStrings returns False.
             If (cReportHeading1 = "") Then
@@ -164,65 +164,65 @@ Public Class SEERReportClass
                 End If
             End If
             lintCount = lintCount + 1
-            cReportHeading2 = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cReportHeading2 = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cReportFooter = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cReportFooter = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cDateCreated = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cDateCreated = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cGeneratedBy = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cGeneratedBy = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cAuthor = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cAuthor = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cFileName = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cFileName = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cTitle = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cTitle = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cDocumentNumber = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cDocumentNumber = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cRevisionNumber = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cRevisionNumber = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cProjectName = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cProjectName = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cStrengthValidation = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cStrengthValidation = objResource.LoadResourceString(lngResourceHandle, lintCount)
 
             lintCount = lintCount + 1
-            cSectionGeneralInformationHeading = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cSectionGeneralInformationHeading = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cSectionInputHeading = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cSectionInputHeading = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cSectionResultHeading = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cSectionResultHeading = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cSubSectionMaterialDTHeading = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cSubSectionMaterialDTHeading = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cSubSectionMaterialSEHeading = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cSubSectionMaterialSEHeading = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cSubSectionGuideHeading = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cSubSectionGuideHeading = objResource.LoadResourceString(lngResourceHandle, lintCount)
 
             lintCount = lintCount + 1
-            cStandardChoosen = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cStandardChoosen = objResource.LoadResourceString(lngResourceHandle, lintCount)
 
             lintCount = lintCount + 1
-            StandrdsArray(0) = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            StandrdsArray(0) = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            StandrdsArray(1) = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            StandrdsArray(1) = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            StandrdsArray(2) = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            StandrdsArray(2) = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            StandrdsArray(3) = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            StandrdsArray(3) = objResource.LoadResourceString(lngResourceHandle, lintCount)
 
             lintCount = lintCount + 1
-            cSubSectionInputHeading = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cSubSectionInputHeading = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cSaveFileDialogFilter = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cSaveFileDialogFilter = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
-            cSaveFileDialogInitialDirectory = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cSaveFileDialogInitialDirectory = objResource.LoadResourceString(lngResourceHandle, lintCount)
             lintCount = lintCount + 1
             ' Only the first error string is loaded, and it serves every validation message.
-            cErrorStrings(0) = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cErrorStrings(0) = objResource.LoadResourceString(lngResourceHandle, lintCount)
 
             lintCount = lintCount + 1
-            cSubsectionResultHeading = objResource.LoadResourceString(CLng(plngRegisterID), lintCount)
+            cSubsectionResultHeading = objResource.LoadResourceString(lngResourceHandle, lintCount)
 
             MapStrings = True
         Catch ex2 As FileNotFoundException
@@ -501,7 +501,7 @@ Public Class SEERReportClass
     ''' </summary>
     Private Function WriteReport() As Boolean
         Dim lintCount As Integer
-        Dim bResultHeadingPending As Boolean = False
+        Dim bResultHeadingWritten As Boolean = False
         Try
 
             'Create file with the user specified file path.
@@ -525,14 +525,14 @@ Public Class SEERReportClass
                             ' The flag is set once the result section heading has been written, so
                             ' the heading appears a single time, just before the first result
                             ' slot. With no result subsections there is no result heading.
-                            If bResultHeadingPending = False Then
+                            If bResultHeadingWritten = False Then
                                 cObjWriteFile.Write(vbNewLine)
                                 cObjWriteFile.Write(vbNewLine)
                                 cObjWriteFile.WriteLine(Trim(UCase(cSectionResultHeading)))
                                 cObjWriteFile.WriteLine("_________________________________________")
                                 cObjWriteFile.Write(vbNewLine)
                                 cObjWriteFile.WriteLine(Trim(UCase(cSubsectionResultHeading)))
-                                bResultHeadingPending = True
+                                bResultHeadingWritten = True
 
                             End If
                     End Select
