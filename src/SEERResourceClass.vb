@@ -27,7 +27,7 @@ Public Class SEERResourceClass
     ''' so the 10000 characters are always enough. Text left over from an earlier call is cut off by
     ''' the returned length.
     ''' </summary>
-    <Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> Dim buft As String = New String(Chr(0), 10000)
+    <Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPWStr)> Dim cStringBuffer As String = New String(Chr(0), 10000)
 
 
     'Only one constructor is created private field is accessible only through public method
@@ -50,7 +50,7 @@ Public Class SEERResourceClass
     Public Function ReadResourceString(ByRef lHandle As Long) As String
         Dim sBuffer As String
         Dim regClass As SEERRegistryClass
-        Dim nFormatIndex As Long = 0
+        Dim hFile As Long = 0
         ' A flag value of 2 is LOAD_LIBRARY_AS_DATAFILE. The library is mapped only for reading
         ' resources, and none of its code runs.
         Const dwFlags As Integer = 2
@@ -68,7 +68,7 @@ Public Class SEERResourceClass
 
                 ' LoadLibraryEx returns 0 on failure, so lHandle is 0 whenever "" comes back from
                 ' this branch.
-                lHandle = LoadLibraryEx(sBuffer, nFormatIndex, dwFlags)
+                lHandle = LoadLibraryEx(sBuffer, hFile, dwFlags)
                 If lHandle = 0 Then
                     Return ""
                 End If
@@ -96,15 +96,13 @@ Public Class SEERResourceClass
     Public Function LoadResourceString(ByVal lHandle As Long, ByVal ResourceId As Integer) As String
         Dim ResourceBuffer As String
         Dim ResourceSize As Long
-        Dim s As String
         Try
             ' The return value is the number of characters copied, and 0 when the id is not found,
             ' which gives "". With a size of 256, a 300-character resource comes back as its first
             ' 255 characters.
-            ResourceSize = LoadString(lHandle, ResourceId, buft, 256)
+            ResourceSize = LoadString(lHandle, ResourceId, cStringBuffer, 256)
             'strip off the n of \n
-            s = buft.Substring(0, ResourceSize)
-            ResourceBuffer = s
+            ResourceBuffer = cStringBuffer.Substring(0, ResourceSize)
 
             Return StripString(ResourceBuffer)
 
@@ -121,8 +119,8 @@ Public Class SEERResourceClass
     '///////////////////////////////////////////////////////////
     Public Function GetResourceHandle() As Long
         Dim regClass As SEERRegistryClass
-        Dim consolebuffer As String
-        Dim nFormatIndex As Long = 0
+        Dim sBuffer As String
+        Dim hFile As Long = 0
 
         Dim h1 As Long = 0
         Dim h As Long = 0
@@ -132,16 +130,16 @@ Public Class SEERResourceClass
             'This code assumes that the resource should be always stored in the DLL 
             If (mAutorisedUser) Then
                 regClass = New SEERRegistryClass("DTSEERV19")
-                consolebuffer = regClass.ReadRegistryKey(SEERRegistryClass.RegistryKeyString.ResourcePath) 'in present version we are calling a fixed dll only one resource dll 
+                sBuffer = regClass.ReadRegistryKey(SEERRegistryClass.RegistryKeyString.ResourcePath) 'in present version we are calling a fixed dll only one resource dll 
                 'is directly used for calling refer registry function where user has to select the directory
-                If consolebuffer = "" Then
+                If sBuffer = "" Then
                     Return 0
                 End If
-                consolebuffer = consolebuffer & "\" & cResoFileName
+                sBuffer = sBuffer & "\" & cResoFileName
                 ' Flag 1 is DONT_RESOLVE_DLL_REFERENCES. Both loads use the same path; the first
                 ' load is released once the second holds the module.
-                h1 = LoadLibraryEx(consolebuffer, CType(nFormatIndex, Long), 1)
-                h = LoadLibraryEx(consolebuffer, CType(nFormatIndex, Long), 2)
+                h1 = LoadLibraryEx(sBuffer, hFile, 1)
+                h = LoadLibraryEx(sBuffer, hFile, 2)
                 FreeLibrary(h1)
 
                 Return h  'success pass the handle to other function also
