@@ -162,56 +162,56 @@ Public Class SEERUnitOfMeasureClass
     ''' that time.
     ''' </summary>
     Public Sub GetActiveDocumentUOM()
-        Dim Lib1 As SolidEdge.Framework.Interop.Application
+        Dim objSEApplication As SolidEdge.Framework.Interop.Application
         Try
             ' GetObject with no path attaches to a running Solid Edge instance. If none is running
-            ' it throws, Lib1 stays Nothing, and no message is shown.
-            Lib1 = CType(GetObject(, "SolidEdge.Application"), SolidEdge.Framework.Interop.Application)
+            ' it throws, objSEApplication stays Nothing, and no message is shown.
+            objSEApplication = GetObject(, "SolidEdge.Application")
             ' Each Item(n) below is a position in the document's UnitsOfMeasure collection.
             ' Positions 1 to 6 and 17 feed the length, angle, area, volume, mass, density and
             ' torque fields in that order.
-            Dim Doc1 As SolidEdge.Framework.Interop.SolidEdgeDocument
+            Dim objSEDocument As SolidEdge.Framework.Interop.SolidEdgeDocument
             ' With no open document, ActiveDocument is Nothing, and the next read throws into the
             ' Catch.
-            Doc1 = CType(Lib1.ActiveDocument, SolidEdge.Framework.Interop.SolidEdgeDocument) 'this should be set based on the document type but for time being as validation is done loo: Doc Not idetified
+            objSEDocument = objSEApplication.ActiveDocument 'this should be set based on the document type but for time being as validation is done loo: Doc Not idetified
             ' and on state activated there cannot be other language support supported apart from dll.
 
 
-            cLengthUnit = Doc1.UnitsOfMeasure.Item(1).units
+            cLengthUnit = objSEDocument.UnitsOfMeasure.Item(1).units
             ' Fields are assigned one after another. If a later Item fails, the earlier fields
             ' hold new values and the rest keep their old ones.
-            cLengthPrecision = Doc1.UnitsOfMeasure.Item(1).precision
+            cLengthPrecision = objSEDocument.UnitsOfMeasure.Item(1).precision
 
 
-            cAngleUnit = Doc1.UnitsOfMeasure.Item(2).units
-            cAnglePrecision = Doc1.UnitsOfMeasure.Item(2).precision
+            cAngleUnit = objSEDocument.UnitsOfMeasure.Item(2).units
+            cAnglePrecision = objSEDocument.UnitsOfMeasure.Item(2).precision
 
 
-            cAreaUnit = Doc1.UnitsOfMeasure.Item(3).units
-            cAreaPrecision = Doc1.UnitsOfMeasure.Item(3).precision
+            cAreaUnit = objSEDocument.UnitsOfMeasure.Item(3).units
+            cAreaPrecision = objSEDocument.UnitsOfMeasure.Item(3).precision
 
 
-            cVolumeUnit = Doc1.UnitsOfMeasure.Item(4).units
-            cVolumePrecision = Doc1.UnitsOfMeasure.Item(4).precision
+            cVolumeUnit = objSEDocument.UnitsOfMeasure.Item(4).units
+            cVolumePrecision = objSEDocument.UnitsOfMeasure.Item(4).precision
 
 
-            cMassUnit = Doc1.UnitsOfMeasure.Item(5).units
-            cMassPrecision = Doc1.UnitsOfMeasure.Item(5).precision
+            cMassUnit = objSEDocument.UnitsOfMeasure.Item(5).units
+            cMassPrecision = objSEDocument.UnitsOfMeasure.Item(5).precision
 
 
-            cDensityUnit = Doc1.UnitsOfMeasure.Item(6).units
-            cDensityPrecision = Doc1.UnitsOfMeasure.Item(6).precision
+            cDensityUnit = objSEDocument.UnitsOfMeasure.Item(6).units
+            cDensityPrecision = objSEDocument.UnitsOfMeasure.Item(6).precision
 
 
-            cTorqueUnit = Doc1.UnitsOfMeasure.Item(17).units
-            cTorquePrecision = Doc1.UnitsOfMeasure.Item(17).precision
+            cTorqueUnit = objSEDocument.UnitsOfMeasure.Item(17).units
+            cTorquePrecision = objSEDocument.UnitsOfMeasure.Item(17).precision
 
-            Doc1 = Nothing
-            Lib1 = Nothing
+            objSEDocument = Nothing
+            objSEApplication = Nothing
         Catch ex As Exception
             ' The message appears only when Solid Edge is reachable and its DisplayAlerts is on;
             ' otherwise the failure is silent.
-            If Lib1 IsNot Nothing AndAlso Lib1.DisplayAlerts = True Then
+            If objSEApplication IsNot Nothing AndAlso objSEApplication.DisplayAlerts = True Then
                 MsgBox(ex.Message)
             End If
 
