@@ -137,18 +137,18 @@ Public Class SEERRegistryClass
     ''' </summary>
     Private Function GetSubKeyValue(ByVal SubKeyName As RegistryKeyString, ByVal SEPath As String) As String
         Dim depath As New IO.DirectoryInfo(SEPath)
-        Dim modeString, partialResPath As String
-        modeString = depath.Parent.FullName
+        Dim parentPath, partialResPath As String
+        parentPath = depath.Parent.FullName
         ' FullName of a drive root already ends in "\", so only add one when it is missing.
-        If Not modeString.EndsWith("\") Then
-            modeString = modeString & "\"
+        If Not parentPath.EndsWith("\") Then
+            parentPath = parentPath & "\"
         End If
 
         Select Case SubKeyName
             Case RegistryKeyString.ParPath
-                Return modeString & "Engineering Reference\Par"
+                Return parentPath & "Engineering Reference\Par"
             Case RegistryKeyString.DataPath
-                Return modeString & "Engineering Reference\Data"
+                Return parentPath & "Engineering Reference\Data"
             Case RegistryKeyString.ResourcePath
                 ' Expects SEPath without a trailing separator, otherwise the path has a doubled
                 ' "\".
@@ -182,8 +182,8 @@ Public Class SEERRegistryClass
                 Dim InstalledPath As String
                 ' Late-bound COM creation by ProgID. If Solid Edge is not registered, this throws
                 ' and the caller gets "False".
-                Dim datapath As SolidEdge.InstallData.Interop.SEInstallData = CreateObject("SolidEdge.InstallData")
-                InstalledPath = datapath.GetInstalledPath
+                Dim objInstallData As SolidEdge.InstallData.Interop.SEInstallData = CreateObject("SolidEdge.InstallData")
+                InstalledPath = objInstallData.GetInstalledPath
                 If InstalledPath <> "" Then
                     Return GetSubKeyValue(SubKeyName, InstalledPath)
                 Else
@@ -208,7 +208,7 @@ Public Class SEERRegistryClass
     ''' <summary>
     ''' Same check as DoesKeyExists but for any key path, and every exception silently means False.
     ''' </summary>
-    Private Function DoesKeyExists1(ByVal KeyName As String) As Boolean
+    Private Function DoesKeyExists(ByVal KeyName As String) As Boolean
         Try
             'Declare local variable
             Dim key As RegistryKey = Nothing
@@ -235,7 +235,7 @@ Public Class SEERRegistryClass
         Try
             ' An existing key returns True without writing the value, so the value is only set
             ' when the key is first created.
-            If DoesKeyExists1(KeyName) = True Then Return True
+            If DoesKeyExists(KeyName) = True Then Return True
 
             Dim key As RegistryKey
             Select Case cKeyHive
@@ -246,7 +246,7 @@ Public Class SEERRegistryClass
             End Select
 
             'Add a Key value
-            If DoesKeyExists1(KeyName) = True Then
+            If DoesKeyExists(KeyName) = True Then
                 key.SetValue(SubKeyName, SubKeyValue)
                 key.Close()
                 Return True
@@ -273,7 +273,7 @@ Public Class SEERRegistryClass
 
     Private Function DeleteSubKey(ByVal KeyName As String, ByVal SubKeyName As String, ByVal SubKeyValue As String) As Boolean
         Try
-            If DoesKeyExists1(KeyName) = True Then
+            If DoesKeyExists(KeyName) = True Then
                 Dim key As RegistryKey
                 Select Case cKeyHive
                     Case RegistryHive.CurrentUser
@@ -307,7 +307,7 @@ Public Class SEERRegistryClass
 
     Private Function DeleteKey(ByVal KeyName As String, ByVal SubKeyName As String, ByVal SubKeyValue As String) As Boolean
         Try
-            If DoesKeyExists1(KeyName) = True Then
+            If DoesKeyExists(KeyName) = True Then
                 Dim key As RegistryKey
                 Select Case cKeyHive
                     Case RegistryHive.CurrentUser
