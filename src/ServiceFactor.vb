@@ -9,7 +9,7 @@ Friend Class ServiceFactor
     ''' Driven-machine shock class, 0 Uniform to 3 Heavy; it starts at 0 to match the button checked
     ''' in the designer.
     ''' </summary>
-    Private t As Short
+    Private cShockClass As Short
     Private cChmHelpFileName As String
     Private cHtmlTopicFileName As String
     Private cApplicationFactor As Double
@@ -43,7 +43,7 @@ Friend Class ServiceFactor
     End Sub 'ShowHtmlHelp(ChmHelpFileName, HtmlTopicFileName)
 
     ''' <summary>
-    ''' Bound to Click, and only a checked button updates t; sender is late-bound, so Checked and
+    ''' Bound to Click, and only a checked button updates the shock class; sender is late-bound, so Checked and
     ''' Name resolve at run time.
     ''' </summary>
     Private Sub optionDrivenMachine_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optionDrivenMachine_2.Click, optionDrivenMachine_1.Click, optionDrivenMachine_0.Click, optionDrivenMachine_3.Click
@@ -51,13 +51,13 @@ Friend Class ServiceFactor
 
             Select Case sender.name
                 Case optionDrivenMachine_0.Name
-                    t = 0
+                    cShockClass = 0
                 Case optionDrivenMachine_1.Name
-                    t = 1
+                    cShockClass = 1
                 Case optionDrivenMachine_2.Name
-                    t = 2
+                    cShockClass = 2
                 Case optionDrivenMachine_3.Name
-                    t = 3
+                    cShockClass = 3
             End Select
 
             SelectValue()
@@ -69,13 +69,13 @@ Friend Class ServiceFactor
     End Sub
 
     ''' <summary>
-    ''' Rows are the shock class t, columns the driving-machine index. Each step right adds 0.25,
-    ''' and light, moderate and heavy shocks add 0.1, 0.25 and 0.5 to the uniform row, so t = 2 with
+    ''' Rows are the shock class, columns the driving-machine index. Each step right adds 0.25,
+    ''' and light, moderate and heavy shocks add 0.1, 0.25 and 0.5 to the uniform row, so class 2 with
     ''' index 3 gives 1.25 + 0.75 = 2. An index outside 0 to 3 leaves the text unchanged.
     ''' </summary>
     Private Sub SelectValue()
 
-        Select Case t
+        Select Case cShockClass
             Case 0
                 If comboDrivingMachine.SelectedIndex = 0 Then txtApplicationFactor.Text = 1
                 If comboDrivingMachine.SelectedIndex = 1 Then txtApplicationFactor.Text = 1.25
@@ -104,9 +104,9 @@ Friend Class ServiceFactor
         On Error Resume Next
         Dim tempValue As Double
 
-        Dim SEERreg As New SEERReginalSetttingsClass(mPassword)
+        Dim objRegionalSettings As New SEERReginalSetttingsClass(mPassword)
 
-        tempValue = SEERreg.FormatNumber(SEERreg.Get_ValidLocalValue(ApplicationFactor, txtApplicationFactor.Text, ""), "")
+        tempValue = objRegionalSettings.FormatNumber(objRegionalSettings.Get_ValidLocalValue(ApplicationFactor, txtApplicationFactor.Text, ""), "")
         ' Only 1 to 4 inclusive is accepted; the text is then reset to the stored factor, and the
         ' dialog closes with OK either way.
         If tempValue >= 1 And tempValue <= 4 Then
@@ -115,7 +115,7 @@ Friend Class ServiceFactor
 
         txtApplicationFactor.Text = ApplicationFactor
 
-        SEERreg = Nothing
+        objRegionalSettings = Nothing
 
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
