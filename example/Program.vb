@@ -2,8 +2,8 @@ Imports SEERCommon.SEERReportClass
 Imports SolidEdge.Framework.Interop
 
 ''' <summary>
-''' Calls each class of the library as a calculation module does, with the stand-in host from stubs/. Start it with
-''' SEER_HOST_INSTALL_DIR set to the folder that holds ResDLLs (see README.md).
+''' Calls each class of the library as a calculation module does, with the stand-in host from
+''' stubs/. Start it with SEER_HOST_INSTALL_DIR set to the folder that holds ResDLLs (see README.md).
 ''' </summary>
 Module Program
 
